@@ -1,0 +1,89 @@
+Imports ObjLib
+
+Partial Class FormOptions
+    Inherits System.Windows.Forms.Form
+
+    Private Sub FormOptions_Load(sender As System.Object, e As System.EventArgs)
+        islemyapma = True
+        Call LoadProfiles()
+        Call LanguageSetting()
+
+        If selectedProfile.Selection_Modes_UseShiftToAdd Then
+            CheckSelectUseShiftSelection.Checked = True
+        End If
+
+        TextBoxFileConverterPath.Text = GetSetting("MySetCAD2", "TeighaPath", "Path", "")
+
+        Dim HatchOpen As Boolean = GetSetting("MySetCAD2", "DxfDwgOpen", "HatchOpen", CStr(False))
+        If HatchOpen = True Then
+            CheckDwgDxfFileOpen.Checked = True
+        Else
+            CheckDwgDxfFileOpen.Checked = False
+        End If
+        islemyapma = False
+    End Sub
+
+    Public Sub LoadProfiles()
+        islemyapma = True
+        ListProfileNames.Items.Clear()
+        If System.IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\setcad\Profiles3.prf") = True Then
+            Dim binfmtr As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            Dim FileStr As New IO.FileStream(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\setcad\Profiles3.prf", IO.FileMode.Open)
+            Class1.GlobalSettingsCollection = DirectCast(binfmtr.Deserialize(FileStr), Collection)
+            FileStr.Close()
+        End If
+        Dim profilSett As GlobalSettingsStructure
+        For Each profilSett In Class1.GlobalSettingsCollection
+            ListProfileNames.Items.Add(profilSett.Name)
+        Next
+        islemyapma = False
+        ListProfileNames.SelectedItem = Class1.ActiveGlobalSettings.Name
+        ListBoxContext.SelectedIndex = 0
+        selectedProfile = Class1.GlobalSettingsCollection(ListProfileNames.SelectedItem)
+        LabelCurrentProfile.Text = selectedProfile.Name
+
+        Call fillProfileData(selectedProfile)
+    End Sub
+
+    Public Sub ComboColorsFill(ByVal ComboBox1 As ComboBox)
+        islemyapma = True
+        ComboBox1.Items.Clear()
+        Dim listitem As ListViewItem = New ListViewItem
+        listitem.Tag = "Red"
+        ComboBox1.Items.Add(listitem)
+        listitem = New ListViewItem
+        listitem.Tag = "Yellow"
+        ComboBox1.Items.Add(listitem)
+        listitem = New ListViewItem
+        listitem.Tag = "Green"
+        ComboBox1.Items.Add(listitem)
+        listitem = New ListViewItem
+        listitem.Tag = "Cyan"
+        ComboBox1.Items.Add(listitem)
+        listitem = New ListViewItem
+        listitem.Tag = "Blue"
+        ComboBox1.Items.Add(listitem)
+        listitem = New ListViewItem
+        listitem.Tag = "Magenta"
+        ComboBox1.Items.Add(listitem)
+        listitem = New ListViewItem
+        listitem.Tag = "White"
+        ComboBox1.Items.Add(listitem)
+        listitem = New ListViewItem
+        listitem.Tag = "Black"
+        ComboBox1.Items.Add(listitem)
+        listitem = New ListViewItem
+        listitem.Tag = "125,145,100"
+        ComboBox1.Items.Add(listitem)
+        For Each sss As String In Me.AdditionalColors
+            listitem = New ListViewItem
+            listitem.Tag = sss
+            ComboBox1.Items.Add(listitem)
+        Next
+        listitem = New ListViewItem
+        listitem.Tag = "Select color..."
+        ComboBox1.Items.Add(listitem)
+        islemyapma = False
+    End Sub
+
+End Class
