@@ -3,7 +3,8 @@ Imports ObjLib
 Partial Class FormOptions
     Inherits System.Windows.Forms.Form
 
-    Private Sub FormOptions_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub FormOptions_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
+        AdditionalColors = New Collection
         islemyapma = True
         Call LoadProfiles()
         Call LanguageSetting()

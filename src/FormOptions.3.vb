@@ -505,4 +505,24 @@ Partial Public Class FormOptions
     Private Sub ListBoxContext_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBoxContext.SelectedIndexChanged
         listboxContextSelectedChanges(ListBoxContext.SelectedIndex)
     End Sub
+
+    ''' <summary>
+    ''' Shows selectedProfile's window-element colours of the context in ComboColor1..11. Context 0,
+    ''' "2D Model Space", is the only one ListBoxContext holds.
+    ''' </summary>
+    Private Sub listboxContextSelectedChanges(ByVal index As Integer)
+        If index = 0 Then
+            ComboColorUpdate(ComboColor1, selectedProfile.Window_2DModel_Color1)
+            ComboColorUpdate(ComboColor2, selectedProfile.Window_2DModel_Color2)
+            ComboColorUpdate(ComboColor3, selectedProfile.Window_2DModel_Color3)
+            ComboColorUpdate(ComboColor4, selectedProfile.Window_2DModel_Color4)
+            ComboColorUpdate(ComboColor5, selectedProfile.Window_2DModel_Color5)
+            ComboColorUpdate(ComboColor6, selectedProfile.Window_2DModel_Color6)
+            ComboColorUpdate(ComboColor7, selectedProfile.Window_2DModel_Color7)
+            ComboColorUpdate(ComboColor8, selectedProfile.Window_2DModel_Color8)
+            ComboColorUpdate(ComboColor9, selectedProfile.Window_2DModel_Color9)
+            ComboColorUpdate(ComboColor10, selectedProfile.Window_2DModel_Color10)
+            ComboColorUpdate(ComboColor11, selectedProfile.Window_2DModel_Color11)
+        End If
+    End Sub
 End Class

@@ -167,7 +167,7 @@ Partial Public Class FormOptions
         End Try
     End Sub
 
-    Private Sub FormOptions_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub FormOptions_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         ' Closing commits the selected profile as active and then pushes the values to the
         ' document.
         ActiveGlobalSettings = selectedProfile
