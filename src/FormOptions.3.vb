@@ -525,4 +525,61 @@ Partial Public Class FormOptions
             ComboColorUpdate(ComboColor11, selectedProfile.Window_2DModel_Color11)
         End If
     End Sub
+
+    Private Sub ComboColor_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboColor1.SelectedIndexChanged, ComboColor2.SelectedIndexChanged, ComboColor3.SelectedIndexChanged, ComboColor4.SelectedIndexChanged, ComboColor5.SelectedIndexChanged, ComboColor6.SelectedIndexChanged, ComboColor7.SelectedIndexChanged, ComboColor8.SelectedIndexChanged, ComboColor9.SelectedIndexChanged, ComboColor10.SelectedIndexChanged, ComboColor11.SelectedIndexChanged
+        If islemyapma = True Then Exit Sub
+        Dim ComboControl1 As ComboBox = sender
+        Dim selectedColor As ListViewItem = ComboControl1.Items.Item(ComboControl1.SelectedIndex)
+        Dim newcolor = GetItemColor(selectedColor, ComboControl1.SelectedIndex)
+        Dim col = comboselectcolor(ComboControl1)
+        If col <> New Color Then newcolor = col
+        Dim newColorVar = (New Vector(newcolor.R, newcolor.G, newcolor.B)) / 255
+        If sender Is ComboColor1 Then selectedProfile.Window_2DModel_Color1 = newColorVar
+        If sender Is ComboColor2 Then selectedProfile.Window_2DModel_Color2 = newColorVar
+        If sender Is ComboColor3 Then selectedProfile.Window_2DModel_Color3 = newColorVar
+        If sender Is ComboColor4 Then selectedProfile.Window_2DModel_Color4 = newColorVar
+        If sender Is ComboColor5 Then selectedProfile.Window_2DModel_Color5 = newColorVar
+        If sender Is ComboColor6 Then selectedProfile.Window_2DModel_Color6 = newColorVar
+        If sender Is ComboColor7 Then selectedProfile.Window_2DModel_Color7 = newColorVar
+        If sender Is ComboColor8 Then selectedProfile.Window_2DModel_Color8 = newColorVar
+        If sender Is ComboColor9 Then selectedProfile.Window_2DModel_Color9 = newColorVar
+        If sender Is ComboColor10 Then selectedProfile.Window_2DModel_Color10 = newColorVar
+        If sender Is ComboColor11 Then selectedProfile.Window_2DModel_Color11 = newColorVar
+    End Sub
+
+    ''' <summary>
+    ''' Puts the default colours of one context back into selectedProfile.
+    ''' </summary>
+    Private Sub RestoreContextColors(ByVal index As Integer)
+        Dim defaults = Class1.GetDefaultProfileData()
+        If index = 0 Then
+            selectedProfile.Window_2DModel_Color1 = defaults.Window_2DModel_Color1
+            selectedProfile.Window_2DModel_Color2 = defaults.Window_2DModel_Color2
+            selectedProfile.Window_2DModel_Color3 = defaults.Window_2DModel_Color3
+            selectedProfile.Window_2DModel_Color4 = defaults.Window_2DModel_Color4
+            selectedProfile.Window_2DModel_Color5 = defaults.Window_2DModel_Color5
+            selectedProfile.Window_2DModel_Color6 = defaults.Window_2DModel_Color6
+            selectedProfile.Window_2DModel_Color7 = defaults.Window_2DModel_Color7
+            selectedProfile.Window_2DModel_Color8 = defaults.Window_2DModel_Color8
+            selectedProfile.Window_2DModel_Color9 = defaults.Window_2DModel_Color9
+            selectedProfile.Window_2DModel_Color10 = defaults.Window_2DModel_Color10
+            selectedProfile.Window_2DModel_Color11 = defaults.Window_2DModel_Color11
+        End If
+    End Sub
+
+    Private Sub DisplayRestoreContext_Click(sender As Object, e As EventArgs) Handles DisplayRestoreContext.Click
+        RestoreContextColors(ListBoxContext.SelectedIndex)
+        listboxContextSelectedChanges(ListBoxContext.SelectedIndex)
+    End Sub
+
+    Private Sub DisplayRestoreAll_Click(sender As Object, e As EventArgs) Handles DisplayRestoreAll.Click
+        For index As Integer = 0 To ListBoxContext.Items.Count - 1
+            RestoreContextColors(index)
+        Next
+        listboxContextSelectedChanges(ListBoxContext.SelectedIndex)
+    End Sub
+
+    Private Sub GroupBoxWindow_Enter(sender As Object, e As EventArgs) Handles GroupBoxWindow.Enter
+        listboxContextSelectedChanges(ListBoxContext.SelectedIndex)
+    End Sub
 End Class

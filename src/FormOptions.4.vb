@@ -32,6 +32,29 @@ Partial Public Class FormOptions
         e.Graphics.DrawRectangle(pen, Rec)
     End Sub
 
+    Private Sub PictureSelectPixBox_Paint(sender As Object, e As PaintEventArgs) Handles PictureSelectPixBox.Paint
+        Dim size = selectedProfile.Selection_PickboxSize
+        Dim Rec As New Rectangle(PictureSelectPixBox.Width / 2 - size / 2, PictureSelectPixBox.Height / 2 - size / 2, size, size)
+        e.Graphics.DrawRectangle(Pens.White, Rec)
+    End Sub
+
+    Private Sub TrackBarPickboxSize_ValueChanged(sender As Object, e As EventArgs) Handles TrackBarPickboxSize.ValueChanged
+        selectedProfile.Selection_PickboxSize = TrackBarPickboxSize.Value
+        PictureSelectPixBox.Invalidate()
+    End Sub
+    Private Sub TrackBarGripSize_ValueChanged(sender As Object, e As EventArgs) Handles TrackBarGripSize.ValueChanged
+        selectedProfile.Selection_GripSize = TrackBarGripSize.Value
+        PictureGripPrev.Invalidate()
+    End Sub
+    Private Sub TrackBarSnapBoxSize_ValueChanged(sender As Object, e As EventArgs) Handles TrackBarSnapBoxSize.ValueChanged
+        selectedProfile.Drafting_SnapBoxSize = TrackBarSnapBoxSize.Value
+        PictureSnapBoxPrev.Invalidate()
+    End Sub
+    Private Sub TrackBarApertureSize_ValueChanged(sender As Object, e As EventArgs) Handles TrackBarApertureSize.ValueChanged
+        selectedProfile.Drafting_SnapApertureSize = TrackBarApertureSize.Value
+        PictureSnapAperture.Invalidate()
+    End Sub
+
     Private Sub ButtonReset_Click(sender As Object, e As EventArgs) Handles ButtonReset.Click
         ' Only the profile whose name matches the default profile's name is replaced. All other
         ' profiles are copied back unchanged and in their original order.
