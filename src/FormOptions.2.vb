@@ -29,9 +29,13 @@ Partial Class FormOptions
         ListProfileNames.Items.Clear()
         If System.IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\setcad\Profiles3.prf") = True Then
             Dim binfmtr As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            binfmtr.Binder = New ProfileFileBinder
             Dim FileStr As New IO.FileStream(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\setcad\Profiles3.prf", IO.FileMode.Open)
-            Class1.GlobalSettingsCollection = DirectCast(binfmtr.Deserialize(FileStr), Collection)
-            FileStr.Close()
+            Try
+                Class1.GlobalSettingsCollection = DirectCast(binfmtr.Deserialize(FileStr), Collection)
+            Finally
+                FileStr.Close()
+            End Try
         End If
         Dim profilSett As GlobalSettingsStructure
         For Each profilSett In Class1.GlobalSettingsCollection

@@ -99,8 +99,8 @@ Partial Public Class FormOptions
     End Sub
 
     ''' <summary>
-    ''' The steps run in order, and the first exception jumps to the empty Catch. The rest is
-    ''' skipped, nothing is reported and the form stays open. The registry value below is written
+    ''' The steps run in order, and the first exception jumps to the Catch. The rest is
+    ''' skipped, its message is shown and the form stays open. The registry value below is written
     ''' before any parsing, so it is kept even when a later step fails.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOptionOK.Click
@@ -259,7 +259,7 @@ Partial Public Class FormOptions
             ' Reached only when every step above has succeeded.
             Me.Close()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -339,12 +339,15 @@ Partial Public Class FormOptions
         Dim rect As Rectangle = New Rectangle(4, e.Bounds.Top + 2, 20, e.Bounds.Height - 5)
         ' The "Select color..." entry gets no swatch, only its text.
         If item.Tag <> "Select color..." Then
-            e.Graphics.FillRectangle(New SolidBrush(item_color), rect)
+            Using itemBrush As New SolidBrush(item_color)
+                e.Graphics.FillRectangle(itemBrush, rect)
+            End Using
             e.Graphics.DrawRectangle(Pens.Gray, rect)
 
         End If
 
         ' Draw the text.
+        itemFont.Dispose()
         itemFont = New Font(font_family, font_size, FontStyle.Regular)
         e.Graphics.DrawString(HexAddress, itemFont, Brushes.Black, New RectangleF(e.Bounds.X + rect.Width + 12, e.Bounds.Y + 1, e.Bounds.Width, e.Bounds.Height))
 
@@ -352,6 +355,7 @@ Partial Public Class FormOptions
         e.DrawFocusRectangle()
 
         ' Dispose of objects.
+        itemFont.Dispose()
         itemFont = Nothing
     End Sub
 

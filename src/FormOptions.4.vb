@@ -14,22 +14,27 @@ Partial Public Class FormOptions
         Dim col As Color = Color.FromArgb(selectedProfile.Selection_GripUnselectedColor.X * 255, selectedProfile.Selection_GripUnselectedColor.Y * 255, selectedProfile.Selection_GripUnselectedColor.Z * 255)
         Dim colB As New SolidBrush(col)
         e.Graphics.FillRectangle(colB, Rec)
+        colB.Dispose()
     End Sub
     Private Sub PictureSnapBoxPrev_Paint(sender As Object, e As PaintEventArgs) Handles PictureSnapBoxPrev.Paint
         Dim size = selectedProfile.Drafting_SnapBoxSize
-        Dim Rec As New Rectangle(PictureGripPrev.Width / 2 - size / 2, PictureGripPrev.Height / 2 - size / 2, size, size)
+        Dim Rec As New Rectangle(PictureSnapBoxPrev.Width / 2 - size / 2, PictureSnapBoxPrev.Height / 2 - size / 2, size, size)
         Dim col As Color = Color.FromArgb(255, 255, 255)
         Dim colB As New SolidBrush(col)
         Dim pen As New Pen(colB)
         e.Graphics.DrawRectangle(pen, Rec)
+        pen.Dispose()
+        colB.Dispose()
     End Sub
     Private Sub PictureSnapAperture_Paint(sender As Object, e As PaintEventArgs) Handles PictureSnapAperture.Paint
         Dim size = selectedProfile.Drafting_SnapApertureSize
-        Dim Rec As New Rectangle(PictureGripPrev.Width / 2 - size / 2, PictureGripPrev.Height / 2 - size / 2, size, size)
+        Dim Rec As New Rectangle(PictureSnapAperture.Width / 2 - size / 2, PictureSnapAperture.Height / 2 - size / 2, size, size)
         Dim col As Color = Color.FromArgb(255, 255, 255)
         Dim colB As New SolidBrush(col)
         Dim pen As New Pen(colB)
         e.Graphics.DrawRectangle(pen, Rec)
+        pen.Dispose()
+        colB.Dispose()
     End Sub
 
     Private Sub PictureSelectPixBox_Paint(sender As Object, e As PaintEventArgs) Handles PictureSelectPixBox.Paint
@@ -135,8 +140,8 @@ Partial Public Class FormOptions
     End Sub
 
     Private Sub ButtonRename_Click(sender As Object, e As EventArgs) Handles ButtonRename.Click
-        ' The first profile can never be renamed.
-        If Not ListProfileNames.SelectedIndex = 0 Then
+        ' The first profile can never be renamed, and nothing is renamed while no profile is selected.
+        If ListProfileNames.SelectedIndex > 0 Then
             Dim selectedProfileStruct = GlobalSettingsCollection(ListProfileNames.SelectedItem)
             Dim newprofilename As String
             newprofilename = selectedProfileStruct.Name
@@ -158,6 +163,7 @@ Partial Public Class FormOptions
             ' to find the entry to swap out.
             Dim pastname = selectedProfileStruct.Name
             selectedProfileStruct.Name = newprofilename
+            If selectedProfile.Name = pastname Then selectedProfile.Name = newprofilename
             ListProfileNames.Items(ListProfileNames.SelectedIndex) = newprofilename
             ListProfileNames.Invalidate()
             ' Collection keys cannot be changed in place, so the whole collection is rebuilt under
@@ -199,8 +205,8 @@ Partial Public Class FormOptions
 
     Private Sub ButtonDelete_Click(sender As Object, e As EventArgs) Handles ButtonDelete.Click
         ' The first profile can never be deleted, so at least one profile always remains for the
-        ' fallback below.
-        If Not ListProfileNames.SelectedIndex = 0 Then
+        ' fallback below. Nothing is deleted while no profile is selected.
+        If ListProfileNames.SelectedIndex > 0 Then
             Dim selectedProfileStruct = GlobalSettingsCollection(ListProfileNames.SelectedItem)
             Dim NewGlobalSettingsCollection As New Collection
             For Each itemS As GlobalSettingsStructure In GlobalSettingsCollection
@@ -334,6 +340,7 @@ Partial Public Class FormOptions
             colorDialog.Location = New Point(ExistingPoint.X - (colorDialog.Width / 2), ExistingPoint.Y - (colorDialog.Height / 2))
             colorDialog.ShowDialog()
             Dim outColor = colorDialog.outColor
+            colorDialog.Dispose()
             If outColor IsNot Nothing Then
                 ' The combo swatch takes channels as 0 to 1 fractions, so each byte is divided by
                 ' 255, while the return value stays in bytes.

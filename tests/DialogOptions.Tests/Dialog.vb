@@ -43,6 +43,13 @@ Public Class Dialog
         Answerer.Start()
     End Sub
 
+    ''' <summary>How many of the given answers no box has taken yet.</summary>
+    Public Shared ReadOnly Property Unanswered As Integer
+        Get
+            Return Answers.Count
+        End Get
+    End Property
+
     Private Shared Sub AnswerBox(sender As Object, e As EventArgs)
         For Each box As Form In Application.OpenForms
             If TypeOf box Is FormOptions OrElse Not box.Modal Then Continue For

@@ -19,10 +19,12 @@ Public Class OkCancelTests
     End Sub
 
     <Fact>
-    Public Sub ANonNumericEntryKeepsTheDialogOpenAndWritesNoFile()
+    Public Sub ANonNumericEntryIsToldAndKeepsTheDialogOpenAndWritesNoFile()
         Using d As New Dialog()
             d.Form.TextBoxAppearanceThreshold.Text = "three"
+            Dialog.Answer(CType(Nothing, String))
             d.Form.ButtonOptionOK.PerformClick()
+            Assert.Equal(0, Dialog.Unanswered)
             Assert.True(d.Form.Visible)
             Assert.False(IO.File.Exists(Dialog.ProfileFile))
         End Using

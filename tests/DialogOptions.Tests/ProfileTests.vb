@@ -36,24 +36,33 @@ Public Class ProfileTests
     End Sub
 
     <Fact>
-    Public Sub RenameKeepsThePlaceButNeverRenamesTheFirst()
+    Public Sub RenameKeepsThePlaceAndTheEditsButNeverRenamesTheFirstOrNone()
         Using d As New Dialog("A", "B", "C")
             d.Form.TabControlOptions.SelectedTab = d.Form.TabProfiles
             Dialog.Answer("X")
+            d.Form.ListProfileNames.SelectedIndex = -1
+            d.Form.ButtonRename.PerformClick()
             d.Form.ListProfileNames.SelectedIndex = 0
             d.Form.ButtonRename.PerformClick()
             d.Form.ListProfileNames.SelectedIndex = 1
+            d.Form.ButtonSetCurrent.PerformClick()
+            d.Form.TrackBarCrossHair.Value = 40
             d.Form.ButtonRename.PerformClick()
             Assert.Equal({"B"}, Dialog.Seen)
             Assert.Equal({"A", "X", "C"}, d.Form.ListProfileNames.Items.Cast(Of String)())
             Assert.Equal({"A", "X", "C"}, Names())
+            d.Form.ButtonOptionOK.PerformClick()
+            Assert.Equal("X", Class1.ActiveGlobalSettings.Name)
+            Assert.Equal(40, Dialog.Saved()("X").Window_Cursor_CrosshairSize)
         End Using
     End Sub
 
     <Fact>
-    Public Sub DeleteRemovesAnyButTheFirstAndMakesTheFirstActive()
+    Public Sub DeleteRemovesAnyButTheFirstOrNoneAndMakesTheFirstActive()
         Using d As New Dialog("A", "B", "C")
             d.Form.TabControlOptions.SelectedTab = d.Form.TabProfiles
+            d.Form.ListProfileNames.SelectedIndex = -1
+            d.Form.ButtonDelete.PerformClick()
             d.Form.ListProfileNames.SelectedIndex = 0
             d.Form.ButtonDelete.PerformClick()
             Assert.Equal({"A", "B", "C"}, Names())
