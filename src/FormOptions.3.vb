@@ -103,7 +103,7 @@ Partial Public Class FormOptions
     ''' skipped, its message is shown and the form stays open. The registry value below is written
     ''' before any parsing, so it is kept even when a later step fails.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOptionOK.Click
+    Private Sub ButtonOptionOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOptionOK.Click
         Try
             '##dosya optionlarini kaydet
             ' INTERFACE
@@ -458,24 +458,24 @@ Partial Public Class FormOptions
     ''' The OK handler never reads TrackBarCrossHair, so this handler is the only path by which the
     ''' crosshair size reaches selectedProfile.
     ''' </summary>
-    Private Sub TrackBar3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBarCrossHair.ValueChanged
+    Private Sub TrackBarCrossHair_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBarCrossHair.ValueChanged
         TextBoxCrosshairSize.Text = TrackBarCrossHair.Value
         selectedProfile.Window_Cursor_CrosshairSize = TrackBarCrossHair.Value
     End Sub
 
-    Private Sub ComboBox1_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ComboGripSelection.DrawItem
+    Private Sub ComboGripSelection_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ComboGripSelection.DrawItem
         ComboColorDrawItem(ComboGripSelection, e)
     End Sub
 
-    Private Sub ComboBox2_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ComboGripUnselect.DrawItem
+    Private Sub ComboGripUnselect_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ComboGripUnselect.DrawItem
         ComboColorDrawItem(ComboGripUnselect, e)
     End Sub
 
-    Private Sub ComboBox3_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ComboGripHover.DrawItem
+    Private Sub ComboGripHover_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ComboGripHover.DrawItem
         ComboColorDrawItem(ComboGripHover, e)
     End Sub
 
-    Private Sub ComboBox4_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ComboGripBorder.DrawItem
+    Private Sub ComboGripBorder_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ComboGripBorder.DrawItem
         ComboColorDrawItem(ComboGripBorder, e)
     End Sub
 
