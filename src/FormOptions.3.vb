@@ -304,10 +304,6 @@ Partial Public Class FormOptions
         Next i
     End Sub
 
-    Private Sub ComboColor_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ComboColor1.DrawItem
-        ComboColorDrawItem(ComboColor1, e)
-    End Sub
-
     ''' <summary>
     ''' Owner-draw for every colour combo: a 20-pixel swatch at the left, then the tag text (not the
     ''' item text) starting 32 pixels in.
