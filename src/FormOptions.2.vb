@@ -32,7 +32,7 @@ Partial Class FormOptions
             binfmtr.Binder = New ProfileFileBinder
             Dim FileStr As New IO.FileStream(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\setcad\Profiles3.prf", IO.FileMode.Open)
             Try
-                Class1.GlobalSettingsCollection = DirectCast(binfmtr.Deserialize(FileStr), Collection)
+                Class1.GlobalSettingsCollection = binfmtr.Deserialize(FileStr)
             Finally
                 FileStr.Close()
             End Try

@@ -281,14 +281,14 @@ Partial Public Class FormOptions
         Dim Blue1 As Integer = CInt(ColorName.Z * 255)
         Dim cApp1 As Color = Color.FromArgb(Red1, Green1, Blue1)
         ' Registered once per distinct "R,G,B" string, before the combo is refilled.
-        AddcolorCollection(CStr(Red1) & "," & CStr(Green1) & "," & CStr(Blue1))
+        AddcolorCollection(Red1 & "," & Green1 & "," & Blue1)
 
         ComboColorsFill(ComboControl1)
         Dim itm1 As Color = New Color
         ' Every item must be a ListViewItem or the cast throws. The first item whose RGB matches
         ' wins and alpha is ignored. If none matches, the selection is left as the refill set it.
         For i As Integer = 0 To ComboControl1.Items.Count - 1
-            Dim item As ListViewItem = CType(ComboControl1.Items(i), ListViewItem)
+            Dim item As ListViewItem = ComboControl1.Items(i)
             If item.Tag IsNot Nothing Then
                 itm1 = GetItemColor(item, i)
 
@@ -313,17 +313,13 @@ Partial Public Class FormOptions
         If e.Index = -1 Then Return
 
         ' Create objects needed to draw.
-        Dim item_color As Color = New Color
-        Dim font_size As Single = 0
-        Dim font_family As FontFamily = Nothing
-        Dim HexAddress As String = ""
-        font_family = FontFamily.GenericSansSerif
-        font_size = 8
+        Dim font_size As Single = 8
+        Dim font_family As FontFamily = FontFamily.GenericSansSerif
 
         ' Find the matching color.
-        Dim item As ListViewItem = CType(ComboBox1.Items(e.Index), ListViewItem)
-        HexAddress = CStr(item.Tag)
-        item_color = GetItemColor(item, e.Index)
+        Dim item As ListViewItem = ComboBox1.Items(e.Index)
+        Dim HexAddress As String = item.Tag
+        Dim item_color As Color = GetItemColor(item, e.Index)
 
         ' Create a font.
         Dim itemFont As Font = New Font(font_family, font_size, FontStyle.Regular)
@@ -343,8 +339,6 @@ Partial Public Class FormOptions
         End If
 
         ' Draw the text.
-        itemFont.Dispose()
-        itemFont = New Font(font_family, font_size, FontStyle.Regular)
         e.Graphics.DrawString(HexAddress, itemFont, Brushes.Black, New RectangleF(e.Bounds.X + rect.Width + 12, e.Bounds.Y + 1, e.Bounds.Width, e.Bounds.Height))
 
         ' Draw the focus rectangle.

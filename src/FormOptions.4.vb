@@ -19,8 +19,7 @@ Partial Public Class FormOptions
     Private Sub PictureSnapBoxPrev_Paint(sender As Object, e As PaintEventArgs) Handles PictureSnapBoxPrev.Paint
         Dim size = selectedProfile.Drafting_SnapBoxSize
         Dim Rec As New Rectangle(PictureSnapBoxPrev.Width / 2 - size / 2, PictureSnapBoxPrev.Height / 2 - size / 2, size, size)
-        Dim col As Color = Color.FromArgb(255, 255, 255)
-        Dim colB As New SolidBrush(col)
+        Dim colB As New SolidBrush(Color.White)
         Dim pen As New Pen(colB)
         e.Graphics.DrawRectangle(pen, Rec)
         pen.Dispose()
@@ -29,8 +28,7 @@ Partial Public Class FormOptions
     Private Sub PictureSnapAperture_Paint(sender As Object, e As PaintEventArgs) Handles PictureSnapAperture.Paint
         Dim size = selectedProfile.Drafting_SnapApertureSize
         Dim Rec As New Rectangle(PictureSnapAperture.Width / 2 - size / 2, PictureSnapAperture.Height / 2 - size / 2, size, size)
-        Dim col As Color = Color.FromArgb(255, 255, 255)
-        Dim colB As New SolidBrush(col)
+        Dim colB As New SolidBrush(Color.White)
         Dim pen As New Pen(colB)
         e.Graphics.DrawRectangle(pen, Rec)
         pen.Dispose()

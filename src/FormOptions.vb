@@ -1,9 +1,5 @@
 Imports System
 Imports System.Windows.Forms
-Imports System.Runtime.InteropServices
-Imports Rectangle = System.Drawing.Rectangle
-Imports WindowsSize = System.Drawing.Size
-Imports Point = System.Drawing.Point
 Imports System.Drawing
 Imports ObjLib
 
