@@ -14,7 +14,7 @@ Partial Class FormOptions
     Friend WithEvents GroupBoxConvertorPath As System.Windows.Forms.GroupBox
     Friend WithEvents GroupBoxFileSave As System.Windows.Forms.GroupBox
     Friend WithEvents ButtonOptionOK As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents ButtonFileConverterPath As System.Windows.Forms.Button
     Friend WithEvents TextBoxFileConverterPath As System.Windows.Forms.TextBox
     Friend WithEvents LabelDwgToDxfConvertor As System.Windows.Forms.Label
     Friend WithEvents TextBoxCrosshairSize As System.Windows.Forms.TextBox
@@ -47,7 +47,7 @@ Partial Class FormOptions
     Friend WithEvents GroupBoxDisplayResolution As System.Windows.Forms.GroupBox
     Friend WithEvents TextBoxSegmentsPolylineCurve As System.Windows.Forms.TextBox
     Friend WithEvents LabelSegmentPolyline As System.Windows.Forms.Label
-    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBoxLayout As System.Windows.Forms.GroupBox
     Friend WithEvents CheckLayoutDispPaperBackground As System.Windows.Forms.CheckBox
     Friend WithEvents CheckLayoutDispPrintableArea As System.Windows.Forms.CheckBox
     Friend WithEvents CheckLayoutDispTab As System.Windows.Forms.CheckBox

@@ -43,7 +43,7 @@ Partial Class FormOptions
         Next
         islemyapma = False
         ListProfileNames.SelectedItem = Class1.ActiveGlobalSettings.Name
-        ListBoxContext.SelectedIndex = 0
+        ComboContext.SelectedIndex = 0
         selectedProfile = Class1.GlobalSettingsCollection(ListProfileNames.SelectedItem)
         LabelCurrentProfile.Text = selectedProfile.Name
 

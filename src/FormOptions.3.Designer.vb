@@ -56,7 +56,7 @@ Partial Class FormOptions
     Friend WithEvents PictureBox12 As PictureBox
     Friend WithEvents PictureBox11 As PictureBox
     Friend WithEvents LabelPath As Label
-    Friend WithEvents Button1 As Button
+    Friend WithEvents ButtonFileSafetyBackupPath As Button
     Friend WithEvents TextBoxFileSafetyBackupPath As TextBox
     Friend WithEvents GroupBoxGripColor As GroupBox
     Friend WithEvents LabelGripBorderColor As Label

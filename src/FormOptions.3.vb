@@ -14,7 +14,7 @@ Partial Public Class FormOptions
     Private Sub fillProfileData(ByVal profile1 As ObjLib.GlobalSettingsStructure)
         ComboColorScheme.SelectedIndex = profile1.Window_ColorScheme
         'INTERFACE
-        listboxContextSelectedChanges(ListBoxContext.SelectedIndex)
+        comboContextSelectedChanges(ComboContext.SelectedIndex)
         CheckLayoutDispTab.Checked = profile1.Window_LayoutDisplayPageTab
         CheckLayoutDispPrintableArea.Checked = profile1.Window_LayoutDisplayPrintableArea
         CheckLayoutDispPaperBackground.Checked = profile1.Window_LayoutDisplayPaperBackground
@@ -72,7 +72,7 @@ Partial Public Class FormOptions
         CheckAutotrackInfo.Checked = profile1.Drafting_Autotrack_DispAutoTrackInfo
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub ButtonFileConverterPath_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonFileConverterPath.Click
         ' Stays set while the file dialog is open and is cleared after it returns.
         Application.UseWaitCursor = True
         Dim f As New OpenFileDialog With {
@@ -496,15 +496,15 @@ Partial Public Class FormOptions
         ComboColorDrawItem(ComboWindowCrossSelectionColor, e)
     End Sub
 
-    Private Sub ListBoxContext_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBoxContext.SelectedIndexChanged
-        listboxContextSelectedChanges(ListBoxContext.SelectedIndex)
+    Private Sub ComboContext_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboContext.SelectedIndexChanged
+        comboContextSelectedChanges(ComboContext.SelectedIndex)
     End Sub
 
     ''' <summary>
     ''' Shows selectedProfile's window-element colours of the context in ComboColor1..11. Context 0,
-    ''' "2D Model Space", is the only one ListBoxContext holds.
+    ''' "2D Model Space", is the only one ComboContext holds.
     ''' </summary>
-    Private Sub listboxContextSelectedChanges(ByVal index As Integer)
+    Private Sub comboContextSelectedChanges(ByVal index As Integer)
         If index = 0 Then
             ComboColorUpdate(ComboColor1, selectedProfile.Window_2DModel_Color1)
             ComboColorUpdate(ComboColor2, selectedProfile.Window_2DModel_Color2)
@@ -562,18 +562,18 @@ Partial Public Class FormOptions
     End Sub
 
     Private Sub DisplayRestoreContext_Click(sender As Object, e As EventArgs) Handles DisplayRestoreContext.Click
-        RestoreContextColors(ListBoxContext.SelectedIndex)
-        listboxContextSelectedChanges(ListBoxContext.SelectedIndex)
+        RestoreContextColors(ComboContext.SelectedIndex)
+        comboContextSelectedChanges(ComboContext.SelectedIndex)
     End Sub
 
     Private Sub DisplayRestoreAll_Click(sender As Object, e As EventArgs) Handles DisplayRestoreAll.Click
-        For index As Integer = 0 To ListBoxContext.Items.Count - 1
+        For index As Integer = 0 To ComboContext.Items.Count - 1
             RestoreContextColors(index)
         Next
-        listboxContextSelectedChanges(ListBoxContext.SelectedIndex)
+        comboContextSelectedChanges(ComboContext.SelectedIndex)
     End Sub
 
     Private Sub GroupBoxWindow_Enter(sender As Object, e As EventArgs) Handles GroupBoxWindow.Enter
-        listboxContextSelectedChanges(ListBoxContext.SelectedIndex)
+        comboContextSelectedChanges(ComboContext.SelectedIndex)
     End Sub
 End Class

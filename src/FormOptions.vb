@@ -18,11 +18,7 @@ Partial Public Class FormOptions
     Friend WithEvents ComboGripUnselect As System.Windows.Forms.ComboBox
     Friend WithEvents LabelUnselectedGripColor As System.Windows.Forms.Label
     Friend WithEvents ComboGripSelection As System.Windows.Forms.ComboBox
-    ''' <summary>
-    ''' This is a ComboBox despite its name. Read and set its selection through ComboBox members
-    ''' such as SelectedIndex and SelectedItem.
-    ''' </summary>
-    Friend WithEvents ListBoxContext As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboContext As System.Windows.Forms.ComboBox
     Friend WithEvents LabelColor10 As System.Windows.Forms.Label
     Friend WithEvents ComboColor10 As System.Windows.Forms.ComboBox
     Friend WithEvents LabelColor9 As System.Windows.Forms.Label
