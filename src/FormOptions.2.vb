@@ -50,44 +50,44 @@ Partial Class FormOptions
         Call fillProfileData(selectedProfile)
     End Sub
 
-    Public Sub ComboColorsFill(ByVal ComboBox1 As ComboBox)
+    Public Sub ComboColorsFill(ByVal combo As ComboBox)
         islemyapma = True
-        ComboBox1.Items.Clear()
+        combo.Items.Clear()
         Dim listitem As ListViewItem = New ListViewItem
         listitem.Tag = "Red"
-        ComboBox1.Items.Add(listitem)
+        combo.Items.Add(listitem)
         listitem = New ListViewItem
         listitem.Tag = "Yellow"
-        ComboBox1.Items.Add(listitem)
+        combo.Items.Add(listitem)
         listitem = New ListViewItem
         listitem.Tag = "Green"
-        ComboBox1.Items.Add(listitem)
+        combo.Items.Add(listitem)
         listitem = New ListViewItem
         listitem.Tag = "Cyan"
-        ComboBox1.Items.Add(listitem)
+        combo.Items.Add(listitem)
         listitem = New ListViewItem
         listitem.Tag = "Blue"
-        ComboBox1.Items.Add(listitem)
+        combo.Items.Add(listitem)
         listitem = New ListViewItem
         listitem.Tag = "Magenta"
-        ComboBox1.Items.Add(listitem)
+        combo.Items.Add(listitem)
         listitem = New ListViewItem
         listitem.Tag = "White"
-        ComboBox1.Items.Add(listitem)
+        combo.Items.Add(listitem)
         listitem = New ListViewItem
         listitem.Tag = "Black"
-        ComboBox1.Items.Add(listitem)
+        combo.Items.Add(listitem)
         listitem = New ListViewItem
         listitem.Tag = "125,145,100"
-        ComboBox1.Items.Add(listitem)
+        combo.Items.Add(listitem)
         For Each sss As String In Me.AdditionalColors
             listitem = New ListViewItem
             listitem.Tag = sss
-            ComboBox1.Items.Add(listitem)
+            combo.Items.Add(listitem)
         Next
         listitem = New ListViewItem
         listitem.Tag = "Select color..."
-        ComboBox1.Items.Add(listitem)
+        combo.Items.Add(listitem)
         islemyapma = False
     End Sub
 

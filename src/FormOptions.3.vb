@@ -222,16 +222,16 @@ Partial Public Class FormOptions
             ' of the same name and the order kept. If no entry matches its name, the edited
             ' profile is not added at all. Two entries with one name make Add throw, and the save
             ' is skipped.
-            Dim af As New Collection()
+            Dim NewGlobalSettingsCollection As New Collection()
             For Each GlobalSettings1 As GlobalSettingsStructure In ObjLib.Class1.GlobalSettingsCollection
                 If GlobalSettings1.Name <> selectedProfile.Name Then
-                    af.Add(GlobalSettings1, GlobalSettings1.Name)
+                    NewGlobalSettingsCollection.Add(GlobalSettings1, GlobalSettings1.Name)
                 Else
-                    af.Add(selectedProfile, selectedProfile.Name)
+                    NewGlobalSettingsCollection.Add(selectedProfile, selectedProfile.Name)
                 End If
             Next
-            Class1.GlobalSettingsCollection = af
-            af = Nothing
+            Class1.GlobalSettingsCollection = NewGlobalSettingsCollection
+            NewGlobalSettingsCollection = Nothing
             'updates on everywhere
             Class1.ActiveDoc1.UpdateGlobalValues()
             'save state               
@@ -272,31 +272,31 @@ Partial Public Class FormOptions
     ''' Shows a profile colour in a colour combo by registering it and selecting the item with the
     ''' same RGB.
     ''' </summary>
-    Public Sub ComboColorUpdate(ByVal ComboControl1 As ComboBox, ByVal ColorName As Vector)
+    Public Sub ComboColorUpdate(ByVal combo As ComboBox, ByVal profileColor As Vector)
         ' Vector components are expected in 0..1 and are scaled to 0..255. For example 0.5 gives
         ' 127.5, which CInt rounds to 128. A component above about 1.002 gives 256, and
         ' Color.FromArgb throws.
-        Dim Red1 As Integer = CInt(ColorName.X * 255)
-        Dim Green1 As Integer = CInt(ColorName.Y * 255)
-        Dim Blue1 As Integer = CInt(ColorName.Z * 255)
-        Dim cApp1 As Color = Color.FromArgb(Red1, Green1, Blue1)
+        Dim Red1 As Integer = CInt(profileColor.X * 255)
+        Dim Green1 As Integer = CInt(profileColor.Y * 255)
+        Dim Blue1 As Integer = CInt(profileColor.Z * 255)
+        Dim targetColor As Color = Color.FromArgb(Red1, Green1, Blue1)
         ' Registered once per distinct "R,G,B" string, before the combo is refilled.
         AddcolorCollection(Red1 & "," & Green1 & "," & Blue1)
 
-        ComboColorsFill(ComboControl1)
-        Dim itm1 As Color = New Color
+        ComboColorsFill(combo)
+        Dim itemColor As Color = New Color
         ' Every item must be a ListViewItem or the cast throws. The first item whose RGB matches
         ' wins and alpha is ignored. If none matches, the selection is left as the refill set it.
-        For i As Integer = 0 To ComboControl1.Items.Count - 1
-            Dim item As ListViewItem = ComboControl1.Items(i)
+        For i As Integer = 0 To combo.Items.Count - 1
+            Dim item As ListViewItem = combo.Items(i)
             If item.Tag IsNot Nothing Then
-                itm1 = GetItemColor(item, i)
+                itemColor = GetItemColor(item, i)
 
-                If cApp1.R = itm1.R And cApp1.G = itm1.G And cApp1.B = itm1.B Then
+                If targetColor.R = itemColor.R And targetColor.G = itemColor.G And targetColor.B = itemColor.B Then
                     ' The flag is True only for this selection change made in code, so handlers
                     ' that run during it see True.
                     islemyapma = True
-                    ComboControl1.SelectedIndex = i
+                    combo.SelectedIndex = i
                     islemyapma = False
                     Return
                 End If
@@ -308,7 +308,7 @@ Partial Public Class FormOptions
     ''' Owner-draw for every colour combo: a 20-pixel swatch at the left, then the tag text (not the
     ''' item text) starting 32 pixels in.
     ''' </summary>
-    Public Sub ComboColorDrawItem(ByVal ComboBox1 As ComboBox, ByVal e As System.Windows.Forms.DrawItemEventArgs)
+    Public Sub ComboColorDrawItem(ByVal combo As ComboBox, ByVal e As System.Windows.Forms.DrawItemEventArgs)
         ' Draw the appropriate combobox item.
         If e.Index = -1 Then Return
 
@@ -317,8 +317,8 @@ Partial Public Class FormOptions
         Dim font_family As FontFamily = FontFamily.GenericSansSerif
 
         ' Find the matching color.
-        Dim item As ListViewItem = ComboBox1.Items(e.Index)
-        Dim HexAddress As String = item.Tag
+        Dim item As ListViewItem = combo.Items(e.Index)
+        Dim itemText As String = item.Tag
         Dim item_color As Color = GetItemColor(item, e.Index)
 
         ' Create a font.
@@ -339,7 +339,7 @@ Partial Public Class FormOptions
         End If
 
         ' Draw the text.
-        e.Graphics.DrawString(HexAddress, itemFont, Brushes.Black, New RectangleF(e.Bounds.X + rect.Width + 12, e.Bounds.Y + 1, e.Bounds.Width, e.Bounds.Height))
+        e.Graphics.DrawString(itemText, itemFont, Brushes.Black, New RectangleF(e.Bounds.X + rect.Width + 12, e.Bounds.Y + 1, e.Bounds.Width, e.Bounds.Height))
 
         ' Draw the focus rectangle.
         e.DrawFocusRectangle()
@@ -358,28 +358,28 @@ Partial Public Class FormOptions
     Public Function GetItemColor(ByVal item As ListViewItem, ByVal index As Integer) As Color
         Dim item_color As Color = New Color
         ' Find the matching color.
-        Dim tempStr As Object = item.Tag
-        If tempStr = "Red" Then
+        Dim tag As Object = item.Tag
+        If tag = "Red" Then
             item_color = Color.Red
-        ElseIf tempStr = "Yellow" Then
+        ElseIf tag = "Yellow" Then
             item_color = Color.Yellow
-        ElseIf tempStr = "Green" Then
+        ElseIf tag = "Green" Then
             item_color = Color.Green
-        ElseIf tempStr = "Cyan" Then
+        ElseIf tag = "Cyan" Then
             item_color = Color.Cyan
-        ElseIf tempStr = "Blue" Then
+        ElseIf tag = "Blue" Then
             item_color = Color.Blue
-        ElseIf tempStr = "Magenta" Then
+        ElseIf tag = "Magenta" Then
             item_color = Color.Magenta
-        ElseIf tempStr = "White" Then
+        ElseIf tag = "White" Then
             item_color = Color.White
-        ElseIf tempStr = "Gray" Then
+        ElseIf tag = "Gray" Then
             item_color = Color.Gray
-        ElseIf tempStr = "Light Gray" Then
+        ElseIf tag = "Light Gray" Then
             item_color = Color.LightGray
-        ElseIf tempStr = "Black" Then
+        ElseIf tag = "Black" Then
             item_color = Color.Black
-        ElseIf tempStr = "Select color..." Then
+        ElseIf tag = "Select color..." Then
         Else
             If item.Tag IsNot Nothing Then
                 Dim colorfromtag() As String = item.Tag.ToString.Split(",")
@@ -522,10 +522,10 @@ Partial Public Class FormOptions
 
     Private Sub ComboColor_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboColor1.SelectedIndexChanged, ComboColor2.SelectedIndexChanged, ComboColor3.SelectedIndexChanged, ComboColor4.SelectedIndexChanged, ComboColor5.SelectedIndexChanged, ComboColor6.SelectedIndexChanged, ComboColor7.SelectedIndexChanged, ComboColor8.SelectedIndexChanged, ComboColor9.SelectedIndexChanged, ComboColor10.SelectedIndexChanged, ComboColor11.SelectedIndexChanged
         If islemyapma = True Then Exit Sub
-        Dim ComboControl1 As ComboBox = sender
-        Dim selectedColor As ListViewItem = ComboControl1.Items.Item(ComboControl1.SelectedIndex)
-        Dim newcolor = GetItemColor(selectedColor, ComboControl1.SelectedIndex)
-        Dim col = comboselectcolor(ComboControl1)
+        Dim combo As ComboBox = sender
+        Dim selectedColor As ListViewItem = combo.Items.Item(combo.SelectedIndex)
+        Dim newcolor = GetItemColor(selectedColor, combo.SelectedIndex)
+        Dim col = comboselectcolor(combo)
         If col <> New Color Then newcolor = col
         Dim newColorVar = (New Vector(newcolor.R, newcolor.G, newcolor.B)) / 255
         If sender Is ComboColor1 Then selectedProfile.Window_2DModel_Color1 = newColorVar

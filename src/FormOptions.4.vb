@@ -64,18 +64,18 @@ Partial Public Class FormOptions
         Dim DefaultProfileVar = GetDefaultProfileData()
         ' The selected profile points at the default data before the collection is rebuilt.
         selectedProfile = DefaultProfileVar
-        Dim iColl As New Collection
+        Dim NewGlobalSettingsCollection As New Collection
         ' The collection is rebuilt rather than edited, because an existing keyed Collection item
         ' cannot be replaced under the same key.
         For Each itemS As GlobalSettingsStructure In GlobalSettingsCollection
             If itemS.Name = DefaultProfileVar.Name Then
-                iColl.Add(DefaultProfileVar, DefaultProfileVar.Name)
+                NewGlobalSettingsCollection.Add(DefaultProfileVar, DefaultProfileVar.Name)
             Else
-                iColl.Add(itemS, itemS.Name)
+                NewGlobalSettingsCollection.Add(itemS, itemS.Name)
             End If
         Next
-        GlobalSettingsCollection = iColl
-        iColl = Nothing
+        GlobalSettingsCollection = NewGlobalSettingsCollection
+        NewGlobalSettingsCollection = Nothing
     End Sub
 
     Private Sub ButtonSetCurrent_Click(sender As Object, e As EventArgs) Handles ButtonSetCurrent.Click
@@ -329,8 +329,8 @@ Partial Public Class FormOptions
     ''' Only the last combo item opens the colour dialog. In every other case, or when the dialog
     ''' yields no colour, the function returns the empty Color, and callers test for that.
     ''' </summary>
-    Public Function comboselectcolor(ComboControl1 As ComboBox) As Color
-        If ComboControl1.SelectedIndex = ComboControl1.Items.Count - 1 Then
+    Public Function comboselectcolor(combo As ComboBox) As Color
+        If combo.SelectedIndex = combo.Items.Count - 1 Then
             Dim colorDialog As New ColorForm
             Dim ExistingPoint = System.Windows.Forms.Cursor.Position
             ' Centres the dialog on the cursor. For example, with the cursor at (800, 600) and a
@@ -342,7 +342,7 @@ Partial Public Class FormOptions
             If outColor IsNot Nothing Then
                 ' The combo swatch takes channels as 0 to 1 fractions, so each byte is divided by
                 ' 255, while the return value stays in bytes.
-                ComboColorUpdate(ComboControl1, New Vector(outColor.R / 255, outColor.G / 255, outColor.B / 255))
+                ComboColorUpdate(combo, New Vector(outColor.R / 255, outColor.G / 255, outColor.B / 255))
                 Return (Color.FromArgb(outColor.R, outColor.G, outColor.B))
             End If
         End If
